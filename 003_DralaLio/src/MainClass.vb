@@ -362,10 +362,11 @@ Public Class MainClass
     Sub Load()
         Try
 
-            ' Only the filled flags are cleared. A slot not written on this pass keeps its old
-            ' text and values, so the display must check the Dolum flag before showing a slot. The
-            ' clearing has to come before the pump scan; otherwise a slot whose pump has stopped
-            ' would still read as filled.
+            ' Only the filled flags and the group counters are cleared, so every pass fills each
+            ' group from its first slot. A slot not written on this pass keeps its old text and
+            ' values, so the display must check the Dolum flag before showing a slot. The clearing
+            ' has to come before the pump scan; otherwise a slot whose pump has stopped would still
+            ' read as filled.
             S_Dolum_1 = False
             S_Dolum_2 = False
             S_Dolum_3 = False
@@ -386,6 +387,7 @@ Public Class MainClass
             O_Dolum_3 = False
             O_Dolum_4 = False
             O_Dolum_5 = False
+            Sarı = 0 : Yeşil = 0 : Kırmızı = 0 : Özel = 0
 
             ' Pumps are checked in ascending number. That order decides which running pumps win
             ' the five slots of a group and the order they appear in.
