@@ -22,35 +22,19 @@ Public Class Part004Tests
     End Sub
 
     <Theory>
-    <InlineData("YRD_27", "", "Harman No Hatalı")>
-    <InlineData("YRD_37", 0, "Set Değeri Hatalı")>
-    <InlineData("YRD_28", "0", "Sayaç Seçimi Hatalı")>
-    <InlineData("YRD_29", "0", "Tank Seçimi Hatalı")>
-    <InlineData("TANK_NO_P3", 6, "Devre Meşgul")>
-    Sub EachRefusalShowsItsOwnDialogAndMarksNothing(field As String, value As Object, caption As String)
+    <InlineData("YRD_27", "", "Harman No Hatalı", DialogResult.OK, "0")>
+    <InlineData("YRD_37", 0, "Set Değeri Hatalı", DialogResult.OK, "0")>
+    <InlineData("YRD_28", "0", "Sayaç Seçimi Hatalı", DialogResult.OK, "0")>
+    <InlineData("YRD_29", "0", "Tank Seçimi Hatalı", DialogResult.OK, "0")>
+    <InlineData("TANK_NO_P3", 6, "Devre Meşgul", DialogResult.OK, "0")>
+    <InlineData("YRD_28", "2", "Sayaç Seçimi Hatalı Olabilir.", DialogResult.OK, "1")>
+    <InlineData("YRD_28", "2", "Sayaç Seçimi Hatalı Olabilir.", DialogResult.Cancel, "0")>
+    <InlineData("TANK_NO_P3", 5, "Tank Seçimi Hatalı Olabilir.", DialogResult.OK, "1")>
+    <InlineData("TANK_NO_P3", 5, "Tank Seçimi Hatalı Olabilir.", DialogResult.Cancel, "0")>
+    Sub EachRefusalShowsItsOwnDialogAndEachDoubtIsMarkedOnlyWhenConfirmed(field As String, value As Object, caption As String, answer As DialogResult, marked As String)
         Dim check As Object = Request()
         CallByName(check, field, CallType.Let, value)
-        Assert.Equal({caption}, Load(check))
-        Assert.Equal("0", check.YRD_30)
-    End Sub
-
-    <Theory>
-    <InlineData(DialogResult.OK, "1")>
-    <InlineData(DialogResult.Cancel, "0")>
-    Sub AMeterOfAnotherPumpIsMarkedOnlyWhenConfirmed(answer As DialogResult, marked As String)
-        Dim check As Object = Request()
-        check.YRD_28 = "2"
-        Assert.Equal({"Sayaç Seçimi Hatalı Olabilir."}, Load(check, answer))
-        Assert.Equal(marked, check.YRD_30)
-    End Sub
-
-    <Theory>
-    <InlineData(DialogResult.OK, "1")>
-    <InlineData(DialogResult.Cancel, "0")>
-    Sub ATankThatOtherPumpsFeedIsMarkedOnlyWhenConfirmed(answer As DialogResult, marked As String)
-        Dim check As Object = Request()
-        check.TANK_NO_P3 = 5
-        Assert.Equal({"Tank Seçimi Hatalı Olabilir."}, Load(check, answer))
+        Assert.Equal({caption}, Load(check, answer))
         Assert.Equal(marked, check.YRD_30)
     End Sub
 
