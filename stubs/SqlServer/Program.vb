@@ -279,9 +279,9 @@ Module Program
         w.Write(CByte(&H81))
         w.Write(CUShort(names.Count))
         For i As Integer = 0 To names.Count - 1
-            Dim column As Integer = i
-            Dim first As Object = rows.Select(Function(row) row(column)).FirstOrDefault(Function(v) Not IsDBNull(v))
             If Not ColumnTypes.TryGetValue(names(i), types(i)) Then
+                Dim column As Integer = i
+                Dim first As Object = rows.Select(Function(row) row(column)).FirstOrDefault(Function(v) Not IsDBNull(v))
                 types(i) = If(TypeOf first Is Double, "float", If(TypeOf first Is String, "nvarchar", "int"))
             End If
             w.Write(0UI)
