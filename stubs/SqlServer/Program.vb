@@ -2,9 +2,9 @@
 ' (local)\DralaLio with database Sayac_Database for the parts' System.Data.SqlClient: it answers
 ' the SQL Server Browser request on UDP 127.0.0.1:1434 with the TCP port it listens on, speaks as
 ' much TDS on that port as the parts use (PRELOGIN without encryption, LOGIN7, SQL batches, RPC
-' sp_executesql with nvarchar parameters) and hands the SQL to an in-memory SQLite database that it
-' makes from Sayac_Database.sql. Text meets int and datetime columns as with SQL Server's us_english
-' login. The data lasts while the program runs.
+' sp_executesql with nvarchar and datetime parameters) and hands the SQL to an in-memory SQLite
+' database that it makes from Sayac_Database.sql. Text meets int and datetime columns as with SQL
+' Server's us_english login. The data lasts while the program runs.
 ' Start: dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll Sayac_Database.sql
 Imports System.Globalization
 Imports System.IO
@@ -160,7 +160,7 @@ Module Program
         Done(w, &HFD, 0, 0)
     End Sub
 
-    ''' <summary>Runs sp_executesql: its statement, its declarations, then the nvarchar values.</summary>
+    ''' <summary>Runs sp_executesql: its statement, its declarations, then the nvarchar and datetime values.</summary>
     Sub Rpc(message As Byte(), w As BinaryWriter)
         Dim r As New BinaryReader(New MemoryStream(message), Encoding.Unicode)
         r.ReadBytes(r.ReadInt32() - 4)
@@ -172,14 +172,17 @@ Module Program
             Dim name As New String(r.ReadChars(r.ReadByte()))
             r.ReadByte()
             Dim type As Byte = r.ReadByte()
-            If type <> &HE7 Then
-                Fail(w, 8016, $"Parameter {name} has TDS type {type}; this server takes nvarchar alone.", &HFE)
+            If type <> &HE7 AndAlso type <> &H6F Then
+                Fail(w, 8016, $"Parameter {name} has TDS type {type}; this server takes nvarchar and datetime alone.", &HFE)
                 Return
             End If
-            Dim size As UShort = r.ReadUInt16()
-            r.ReadBytes(Collation.Length)
             Dim value As String = Nothing
-            If size = &HFFFF Then
+            Dim size As UShort = If(type = &H6F, r.ReadByte(), r.ReadUInt16())
+            If type = &H6F Then
+                ' DATETIMN: days since 1900-01-01, then three-hundredths of a second since midnight.
+                If r.ReadByte() = 8 Then value = New Date(1900, 1, 1).AddDays(r.ReadInt32()).AddMilliseconds(r.ReadUInt32() / 0.3).ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture)
+            ElseIf size = &HFFFF Then
+                r.ReadBytes(Collation.Length)
                 If r.ReadUInt64() <> ULong.MaxValue Then
                     Dim text As New MemoryStream
                     Do
@@ -190,6 +193,7 @@ Module Program
                     value = Encoding.Unicode.GetString(text.ToArray())
                 End If
             Else
+                r.ReadBytes(Collation.Length)
                 Dim length As UShort = r.ReadUInt16()
                 If length <> &HFFFF Then value = Encoding.Unicode.GetString(r.ReadBytes(length))
             End If
