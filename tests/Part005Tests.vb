@@ -34,6 +34,15 @@ Public Class Part005Tests
     End Sub
 
     <Fact>
+    Sub AMeterCodeThatIsNoNumberLeavesTheSlotStopped()
+        Dim start As Object = Transfer("P401", "T5-letters", "x")
+        start.ENABLE_P2 = True
+        Assert.Equal(2, Load(start).Count)
+        Assert.False(start.START_P2)
+        Assert.True(start.ENABLE_P2)
+    End Sub
+
+    <Fact>
     Sub AMeterCodeAbove255WritesNoRowButStillStartsTheSlot()
         Dim batch As String = "T5-" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim start As Object = Transfer("P401", batch, "300")

@@ -207,9 +207,9 @@ Public Class MainClass
     Public Sub Load()
         Dim szSQLConnection As String
         Dim szValue As String
+        Dim SQL As New SqlConnection
         Try
 
-            Dim SQL As New SqlConnection
             SQL.ConnectionString = "Server=(local)\DralaLio;uid=sa;pwd=YOUR_PASSWORD;database=Sayac_Database"
             SQL.Open()
 
@@ -229,9 +229,8 @@ Public Class MainClass
             ' szValue is text, but + with an Integer adds as numbers. For example, "41" + 1 gives
             ' 42, which is stored as "42".
             cmd.Parameters.AddWithValue("@LastValue", CStr(szValue + 1))
-            ' The time is stored as text in the current culture's format, so its form depends on
-            ' the machine's regional settings.
-            cmd.Parameters.AddWithValue("@DateTime", CStr(Now))
+            ' The time is sent as a date, so the server reads it whatever the regional settings.
+            cmd.Parameters.AddWithValue("@DateTime", Now)
             ' AddWithValue with Nothing leaves the parameter unsupplied and the insert fails, so
             ' Nothing is sent as an empty string.
             cmd.Parameters.AddWithValue("@Harman_No", If(YRD_27, ""))
@@ -249,6 +248,8 @@ Public Class MainClass
             ' Shows the full exception text, with the message as the window title. The call blocks
             ' until the user closes it.
             MessageBox.Show(Ex.ToString, Ex.Message)
+        Finally
+            SQL.Close()
         End Try
         Try
             ' Runs even when the insert above failed, so a pump can start without a log row.
@@ -447,270 +448,270 @@ Public Class MainClass
     ''' changes nothing, and so does Nothing, which compares equal to "" and throws no error.
     ''' </summary>
     Public Sub Pompa_Start()
-        ' START is set and ENABLE cleared before the conversions below. If YRD_28 or YRD_29 is not
-        ' a number from 0 to 65535, the conversion throws after both flags are set, and the slot
-        ' keeps its old meter, tank and setpoint.
+        ' START is set and ENABLE cleared after the conversions below. If YRD_28 or YRD_29 is not
+        ' a number from 0 to 65535, the conversion throws before either flag is set, so the slot
+        ' does not start.
         If YRD_25 = "P113" Then
-            START_P1 = True
-            ENABLE_P1 = False
             ' Every slot converts the text code to UShort the same way. The flow meter code
             ' accepted here can be larger than the 0 to 255 that the log row allows.
             MFM_NO_P1 = YRD_28
             TANK_NO_P1 = YRD_29
             ' The setpoint is copied unchanged from YRD_37, the same value logged as Talep_Kg.
             SET_P1 = YRD_37
+            START_P1 = True
+            ENABLE_P1 = False
         End If
         If YRD_25 = "P401" Then
-            START_P2 = True
-            ENABLE_P2 = False
             MFM_NO_P2 = YRD_28
             TANK_NO_P2 = YRD_29
             SET_P2 = YRD_37
+            START_P2 = True
+            ENABLE_P2 = False
         End If
         If YRD_25 = "P402" Then
-            START_P3 = True
-            ENABLE_P3 = False
             MFM_NO_P3 = YRD_28
             TANK_NO_P3 = YRD_29
             SET_P3 = YRD_37
+            START_P3 = True
+            ENABLE_P3 = False
         End If
         If YRD_25 = "P403" Then
-            START_P4 = True
-            ENABLE_P4 = False
             MFM_NO_P4 = YRD_28
             TANK_NO_P4 = YRD_29
             SET_P4 = YRD_37
+            START_P4 = True
+            ENABLE_P4 = False
         End If
         If YRD_25 = "P404" Then
-            START_P5 = True
-            ENABLE_P5 = False
             MFM_NO_P5 = YRD_28
             TANK_NO_P5 = YRD_29
             SET_P5 = YRD_37
+            START_P5 = True
+            ENABLE_P5 = False
         End If
         If YRD_25 = "P405" Then
-            START_P6 = True
-            ENABLE_P6 = False
             MFM_NO_P6 = YRD_28
             TANK_NO_P6 = YRD_29
             SET_P6 = YRD_37
+            START_P6 = True
+            ENABLE_P6 = False
         End If
         If YRD_25 = "P406" Then
-            START_P7 = True
-            ENABLE_P7 = False
             MFM_NO_P7 = YRD_28
             TANK_NO_P7 = YRD_29
             SET_P7 = YRD_37
+            START_P7 = True
+            ENABLE_P7 = False
         End If
         If YRD_25 = "P416" Then
-            START_P8 = True
-            ENABLE_P8 = False
             MFM_NO_P8 = YRD_28
             TANK_NO_P8 = YRD_29
             SET_P8 = YRD_37
+            START_P8 = True
+            ENABLE_P8 = False
         End If
         If YRD_25 = "P424" Then
-            START_P9 = True
-            ENABLE_P9 = False
             MFM_NO_P9 = YRD_28
             TANK_NO_P9 = YRD_29
             SET_P9 = YRD_37
+            START_P9 = True
+            ENABLE_P9 = False
         End If
         If YRD_25 = "P425" Then
-            START_P10 = True
-            ENABLE_P10 = False
             MFM_NO_P10 = YRD_28
             TANK_NO_P10 = YRD_29
             SET_P10 = YRD_37
+            START_P10 = True
+            ENABLE_P10 = False
         End If
         If YRD_25 = "P426" Then
-            START_P11 = True
-            ENABLE_P11 = False
             MFM_NO_P11 = YRD_28
             TANK_NO_P11 = YRD_29
             SET_P11 = YRD_37
+            START_P11 = True
+            ENABLE_P11 = False
         End If
         If YRD_25 = "P429" Then
-            START_P12 = True
-            ENABLE_P12 = False
             MFM_NO_P12 = YRD_28
             TANK_NO_P12 = YRD_29
             SET_P12 = YRD_37
+            START_P12 = True
+            ENABLE_P12 = False
         End If
         If YRD_25 = "P430" Then
-            START_P13 = True
-            ENABLE_P13 = False
             MFM_NO_P13 = YRD_28
             TANK_NO_P13 = YRD_29
             SET_P13 = YRD_37
+            START_P13 = True
+            ENABLE_P13 = False
         End If
         If YRD_25 = "P434" Then
-            START_P14 = True
-            ENABLE_P14 = False
             MFM_NO_P14 = YRD_28
             TANK_NO_P14 = YRD_29
             SET_P14 = YRD_37
+            START_P14 = True
+            ENABLE_P14 = False
         End If
         If YRD_25 = "P437" Then
-            START_P15 = True
-            ENABLE_P15 = False
             MFM_NO_P15 = YRD_28
             TANK_NO_P15 = YRD_29
             SET_P15 = YRD_37
+            START_P15 = True
+            ENABLE_P15 = False
         End If
         ' The name must match "P438P" in full, so "P438" starts nothing.
         If YRD_25 = "P438P" Then
-            START_P16 = True
-            ENABLE_P16 = False
             MFM_NO_P16 = YRD_28
             TANK_NO_P16 = YRD_29
             SET_P16 = YRD_37
+            START_P16 = True
+            ENABLE_P16 = False
         End If
         If YRD_25 = "P439" Then
-            START_P17 = True
-            ENABLE_P17 = False
             MFM_NO_P17 = YRD_28
             TANK_NO_P17 = YRD_29
             SET_P17 = YRD_37
+            START_P17 = True
+            ENABLE_P17 = False
         End If
         If YRD_25 = "P440" Then
-            START_P18 = True
-            ENABLE_P18 = False
             MFM_NO_P18 = YRD_28
             TANK_NO_P18 = YRD_29
             SET_P18 = YRD_37
+            START_P18 = True
+            ENABLE_P18 = False
         End If
         If YRD_25 = "P441" Then
-            START_P19 = True
-            ENABLE_P19 = False
             MFM_NO_P19 = YRD_28
             TANK_NO_P19 = YRD_29
             SET_P19 = YRD_37
+            START_P19 = True
+            ENABLE_P19 = False
         End If
 
         ' The slot numbers do not follow the name order. Slot 22 is "P503" and slot 27 is "P407",
         ' so find a pump by its name, not by its slot number.
         If YRD_25 = "P442" Then
-            START_P20 = True
-            ENABLE_P20 = False
             MFM_NO_P20 = YRD_28
             TANK_NO_P20 = YRD_29
             SET_P20 = YRD_37
+            START_P20 = True
+            ENABLE_P20 = False
         End If
 
         If YRD_25 = "P461" Then
-            START_P21 = True
-            ENABLE_P21 = False
             MFM_NO_P21 = YRD_28
             TANK_NO_P21 = YRD_29
             SET_P21 = YRD_37
+            START_P21 = True
+            ENABLE_P21 = False
         End If
         If YRD_25 = "P503" Then
-            START_P22 = True
-            ENABLE_P22 = False
             MFM_NO_P22 = YRD_28
             TANK_NO_P22 = YRD_29
             SET_P22 = YRD_37
+            START_P22 = True
+            ENABLE_P22 = False
         End If
         If YRD_25 = "P618" Then
-            START_P23 = True
-            ENABLE_P23 = False
             MFM_NO_P23 = YRD_28
             TANK_NO_P23 = YRD_29
             SET_P23 = YRD_37
+            START_P23 = True
+            ENABLE_P23 = False
         End If
         If YRD_25 = "P619" Then
-            START_P24 = True
-            ENABLE_P24 = False
             MFM_NO_P24 = YRD_28
             TANK_NO_P24 = YRD_29
             SET_P24 = YRD_37
+            START_P24 = True
+            ENABLE_P24 = False
         End If
         If YRD_25 = "P620" Then
-            START_P25 = True
-            ENABLE_P25 = False
             MFM_NO_P25 = YRD_28
             TANK_NO_P25 = YRD_29
             SET_P25 = YRD_37
+            START_P25 = True
+            ENABLE_P25 = False
         End If
         If YRD_25 = "P621" Then
-            START_P26 = True
-            ENABLE_P26 = False
             MFM_NO_P26 = YRD_28
             TANK_NO_P26 = YRD_29
             SET_P26 = YRD_37
+            START_P26 = True
+            ENABLE_P26 = False
         End If
         If YRD_25 = "P407" Then
-            START_P27 = True
-            ENABLE_P27 = False
             MFM_NO_P27 = YRD_28
             TANK_NO_P27 = YRD_29
             SET_P27 = YRD_37
+            START_P27 = True
+            ENABLE_P27 = False
         End If
 
         If YRD_25 = "P408" Then
-            START_P28 = True
-            ENABLE_P28 = False
             MFM_NO_P28 = YRD_28
             TANK_NO_P28 = YRD_29
             SET_P28 = YRD_37
+            START_P28 = True
+            ENABLE_P28 = False
         End If
         If YRD_25 = "P418" Then
-            START_P29 = True
-            ENABLE_P29 = False
             MFM_NO_P29 = YRD_28
             TANK_NO_P29 = YRD_29
             SET_P29 = YRD_37
+            START_P29 = True
+            ENABLE_P29 = False
         End If
         If YRD_25 = "P419" Then
-            START_P30 = True
-            ENABLE_P30 = False
             MFM_NO_P30 = YRD_28
             TANK_NO_P30 = YRD_29
             SET_P30 = YRD_37
+            START_P30 = True
+            ENABLE_P30 = False
         End If
         If YRD_25 = "P422" Then
-            START_P31 = True
-            ENABLE_P31 = False
             MFM_NO_P31 = YRD_28
             TANK_NO_P31 = YRD_29
             SET_P31 = YRD_37
+            START_P31 = True
+            ENABLE_P31 = False
         End If
         If YRD_25 = "P423" Then
-            START_P32 = True
-            ENABLE_P32 = False
             MFM_NO_P32 = YRD_28
             TANK_NO_P32 = YRD_29
             SET_P32 = YRD_37
+            START_P32 = True
+            ENABLE_P32 = False
         End If
         If YRD_25 = "P431" Then
-            START_P33 = True
-            ENABLE_P33 = False
             MFM_NO_P33 = YRD_28
             TANK_NO_P33 = YRD_29
             SET_P33 = YRD_37
+            START_P33 = True
+            ENABLE_P33 = False
         End If
         If YRD_25 = "P435" Then
-            START_P34 = True
-            ENABLE_P34 = False
             MFM_NO_P34 = YRD_28
             TANK_NO_P34 = YRD_29
             SET_P34 = YRD_37
+            START_P34 = True
+            ENABLE_P34 = False
         End If
         If YRD_25 = "P436" Then
-            START_P35 = True
-            ENABLE_P35 = False
             MFM_NO_P35 = YRD_28
             TANK_NO_P35 = YRD_29
             SET_P35 = YRD_37
+            START_P35 = True
+            ENABLE_P35 = False
         End If
         ' "PB1" is the only name without a P-number form. It uses the last slot, 36.
         If YRD_25 = "PB1" Then
-            START_P36 = True
-            ENABLE_P36 = False
             MFM_NO_P36 = YRD_28
             TANK_NO_P36 = YRD_29
             SET_P36 = YRD_37
+            START_P36 = True
+            ENABLE_P36 = False
         End If
     End Sub
 
