@@ -11,14 +11,22 @@ Public Class Part001Tests
         start.YRD_28 = "16"
         start.YRD_29 = "5"
         start.YRD_37 = 1000
-        Assert.Empty(Load(start))
         Dim close As Object = Part(1)
-        close.MFM_NO_P31 = start.MFM_NO_P31
-        close.TANK_NO_P31 = start.TANK_NO_P31
-        close.SET_P31 = start.SET_P31
         close.GECEN_MIK_P31 = 980
         close.SAYFA_NO = 2
-        Assert.Empty(Load(close))
+        ' Turkish regional settings write dates as day.month.year; 005 and 001 still log the times.
+        InCulture("tr-TR", Sub()
+                               Assert.Empty(Load(start))
+                               ' Another pump's open row and a closed P422 row share the open row's LastValue.
+                               Dim lastValue As String = Sql("SELECT [LastValue] FROM Table1 WHERE [Harman_No] = @p0", batch)(0).ToString()
+                               Sql("INSERT INTO Table1([LastValue],[Harman_No],[Pompa_No]) VALUES(@p0,@p1,@p2)", lastValue, batch & "-other", "P401")
+                               Sql("INSERT INTO Table1([LastValue],[Harman_No],[Pompa_No],[Transfer_Kg],[DateTime_Son]) VALUES(@p0,@p1,@p2,@p3,@p4)", lastValue, batch & "-other", "P422", "500", "1/1/2001 0:0:0")
+                               close.MFM_NO_P31 = start.MFM_NO_P31
+                               close.TANK_NO_P31 = start.TANK_NO_P31
+                               close.SET_P31 = start.SET_P31
+                               Assert.Empty(Load(close))
+                           End Sub)
+        Assert.Equal(0, Sql("SELECT count(*) FROM Table1 WHERE [Harman_No] = @p0 AND [Transfer_Kg] = @p1", batch & "-other", "980")(0))
         Dim row As Object() = Sql("SELECT [Transfer_Kg], [DateTime_Son] FROM Table1 WHERE [Harman_No] = @p0", batch)
         Assert.Equal(980, row(0))
         Assert.IsType(Of Date)(row(1))

@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -36,6 +37,17 @@ Module Runtime
         End Using
         Return captions
     End Function
+
+    ''' <summary>Runs the given steps under another culture, as on a plant computer set up for that region.</summary>
+    Sub InCulture(name As String, steps As Action)
+        Dim was As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo(name)
+        Try
+            steps()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
+    End Sub
 
     ''' <summary>Runs SQL with @p0, @p1 … against the stand-in and returns the first row, if any.</summary>
     Function Sql(text As String, ParamArray values As Object()) As Object()

@@ -19,8 +19,8 @@ Public Class MainClass
             Exit Sub
         End If
 
+        Dim conn As New SqlClient.SqlConnection       'SQL BAĞLANTI İSMİ
         Try
-            Dim conn As New SqlClient.SqlConnection       'SQL BAĞLANTI İSMİ
 
             conn.ConnectionString = "Server=(local)\DralaLio;uid=sa;pwd=<password>;database=Sayac_Database"              'BAĞLANTI PARAMETRELERİ BELİRLENİR.
             conn.Open()                                     'VERİ TABANI BAĞLANTISI AÇILIR.
@@ -43,19 +43,21 @@ Public Class MainClass
 
             Komut2 = "UPDATE Table1 SET [Transfer_Kg] = @TransferKg"
             Komut2 = Komut2 & ",[DateTime_Son] = @DateTimeSon"
-            ' Rows are matched by LastValue alone, without the pump or end-time condition.
-            Komut2 = Komut2 & "  WHERE [Lastvalue] = @LastValue"
+            ' Only the open record of this pump is matched, with the same conditions as above.
+            Komut2 = Komut2 & "  WHERE [Lastvalue] = @LastValue and [DateTime_Son] is Null and [Pompa_No] = 'P422'"
 
             command2 = New SqlClient.SqlCommand(Komut2, conn)
             command2.Parameters.AddWithValue("@TransferKg", CStr(GECEN_MIK_P31))
-            ' Both values are sent as text; Now is formatted by the current culture.
-            command2.Parameters.AddWithValue("@DateTimeSon", CStr(Now))
+            ' The end time is sent as a date, so the server reads it whatever the current culture.
+            command2.Parameters.AddWithValue("@DateTimeSon", Now)
             command2.Parameters.AddWithValue("@LastValue", LastValue)
             command2.ExecuteNonQuery()
 
             conn.Close()
         Catch ex As Exception
             MessageBox.Show(ex.ToString, ex.Message)
+        Finally
+            conn.Close()
         End Try
 1:
         ' Reached after success and after any error alike.
