@@ -25,9 +25,12 @@ Public Class Part006Tests
 
     <Fact>
     Sub ReportsEachRowOfTheDayWithItsDifferenceAndOpenFlag()
-        Assert.Equal({
-            "1¶T6-A¶P401¶S403¶B5¶1000¶1050¶50¶" & CStr(Day.AddHours(10)) & "¶" & CStr(Day.AddHours(11)) & "¶0¶",
-            "2¶T6-B¶P402¶S402¶B6¶500¶¶-500¶" & CStr(Day.AddSeconds(86399)) & "¶¶1¶"}, Report(""))
+        ' Turkish regional settings write the day as 03.02.2001, which the server would not read as text.
+        InCulture("tr-TR", Sub()
+                               Assert.Equal({
+                                   "1¶T6-A¶P401¶S403¶B5¶1000¶1050¶50¶" & CStr(Day.AddHours(10)) & "¶" & CStr(Day.AddHours(11)) & "¶0¶",
+                                   "2¶T6-B¶P402¶S402¶B6¶500¶¶-500¶" & CStr(Day.AddSeconds(86399)) & "¶¶1¶"}, Report(""))
+                           End Sub)
     End Sub
 
     <Fact>

@@ -5,10 +5,10 @@ Public Class MainClass
     Public RAPOR_DATE As Date
     Public RAPOR_HARMAN_NO As String
     Sub Load()
+        Dim mySQlConnection As System.Data.SqlClient.SqlConnection
+        mySQlConnection = New System.Data.SqlClient.SqlConnection
         Try
 
-            Dim mySQlConnection As System.Data.SqlClient.SqlConnection
-            mySQlConnection = New System.Data.SqlClient.SqlConnection
             mySQlConnection.ConnectionString = "Server=(local)\DralaLio;uid=sa;pwd=YOUR_PASSWORD;database=Sayac_Database"
             mySQlConnection.Open()
 
@@ -17,13 +17,11 @@ Public Class MainClass
             Dim myReader As System.Data.SqlClient.SqlDataReader
             Dim mySQLString As String
 
-            ' The date text follows the current culture and the server parses it, with the range
-            ' ending at 23:59:59.
-            Dim D_1 As String = RAPOR_DATE.Date
-            D_1 = D_1 + " 0:0:0"
-            Dim D_2 As String = RAPOR_DATE.Date
-            D_2 = D_2 + " 23:59:59"
-            mySQLString = "SELECT [Harman_No],[Pompa_No],[Sayac_No],[Tank_No],[Talep_Kg],[Transfer_Kg],[DateTime],[DateTime_Son] From Table1 Where [DateTime] >= @D_1 and [DateTime] <= @D_2"
+            ' The range runs from the day's midnight up to the next one and is sent as dates, so the
+            ' server reads it whatever the current culture.
+            Dim D_1 As Date = RAPOR_DATE.Date
+            Dim D_2 As Date = D_1.AddDays(1)
+            mySQLString = "SELECT [Harman_No],[Pompa_No],[Sayac_No],[Tank_No],[Talep_Kg],[Transfer_Kg],[DateTime],[DateTime_Son] From Table1 Where [DateTime] >= @D_1 and [DateTime] < @D_2"
             ' An empty or Nothing batch number reports all batches.
             If RAPOR_HARMAN_NO <> "" Then
                 mySQLString = mySQLString & " and [Harman_No] = @Harman_No"
@@ -77,6 +75,8 @@ Public Class MainClass
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString, ex.Message)
+        Finally
+            mySQlConnection.Close()
         End Try
         ' This is a separate Try so file 1 is closed even when the query failed.
         Try
