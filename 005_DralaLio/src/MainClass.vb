@@ -202,7 +202,7 @@ Public Class MainClass
     Public YRD_37 As UShort
     ''' <summary>
     ''' Writes one log row, then starts the pump. Each step has its own Try block, so a failed
-    ''' insert is reported but the pump is still started.
+    ''' insert is reported but the pump is still started, unless its meter or tank code is no number.
     ''' </summary>
     Public Sub Load()
         Dim szSQLConnection As String
