@@ -177,12 +177,17 @@ Module Program
                 Return
             End If
             Dim value As String = Nothing
-            Dim size As UShort = If(type = &H6F, r.ReadByte(), r.ReadUInt16())
             If type = &H6F Then
-                ' DATETIMN: days since 1900-01-01, then three-hundredths of a second since midnight.
+                ' DATETIMN: its maximum length, its length, then days since 1900-01-01 and
+                ' three-hundredths of a second since midnight.
+                r.ReadByte()
                 If r.ReadByte() = 8 Then value = New Date(1900, 1, 1).AddDays(r.ReadInt32()).AddMilliseconds(r.ReadUInt32() / 0.3).ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture)
-            ElseIf size = &HFFFF Then
-                r.ReadBytes(Collation.Length)
+                values.Add(New KeyValuePair(Of String, String)(name, value))
+                Continue While
+            End If
+            Dim size As UShort = r.ReadUInt16()
+            r.ReadBytes(Collation.Length)
+            If size = &HFFFF Then
                 If r.ReadUInt64() <> ULong.MaxValue Then
                     Dim text As New MemoryStream
                     Do
@@ -193,7 +198,6 @@ Module Program
                     value = Encoding.Unicode.GetString(text.ToArray())
                 End If
             Else
-                r.ReadBytes(Collation.Length)
                 Dim length As UShort = r.ReadUInt16()
                 If length <> &HFFFF Then value = Encoding.Unicode.GetString(r.ReadBytes(length))
             End If
