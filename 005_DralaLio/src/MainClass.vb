@@ -205,7 +205,7 @@ Public Class MainClass
     ''' insert is reported but the pump is still started, unless its meter or tank code is no number.
     ''' </summary>
     Public Sub Load()
-        Dim szSQLConnection As String
+        Dim szSQLCommand As String
         Dim szValue As String
         Dim SQL As New SqlConnection
         Try
@@ -213,19 +213,19 @@ Public Class MainClass
             SQL.ConnectionString = "Server=(local)\DralaLio;uid=sa;pwd=YOUR_PASSWORD;database=Sayac_Database"
             SQL.Open()
 
-            szSQLConnection = "SELECT Max(LastValue) FROM Table1" 'Comand Text
-            Dim cmk As New SqlCommand(szSQLConnection, SQL)
+            szSQLCommand = "SELECT Max(LastValue) FROM Table1" 'Command Text
+            Dim cmdMax As New SqlCommand(szSQLCommand, SQL)
             ' Max over an empty table is NULL. DBNull.ToString gives "" and Val("") gives 0, so
             ' the first row gets sequence 1.
-            szValue = Val(cmk.ExecuteScalar.ToString)
-            szSQLConnection = "INSERT INTO Table1([LastValue],[DateTime],[Harman_No],[Pompa_No],[Sayac_No],[Tank_No],[Talep_Kg])" 'Comand Text
-            szSQLConnection += " VALUES(@LastValue,@DateTime"
-            szSQLConnection += ",@Harman_No"
-            szSQLConnection += ",@Pompa_No"
-            szSQLConnection += ",@Sayac_No"
-            szSQLConnection += ",@Tank_No"
-            szSQLConnection += ",@Talep_Kg)"
-            Dim cmd As New SqlCommand(szSQLConnection, SQL)
+            szValue = Val(cmdMax.ExecuteScalar.ToString)
+            szSQLCommand = "INSERT INTO Table1([LastValue],[DateTime],[Harman_No],[Pompa_No],[Sayac_No],[Tank_No],[Talep_Kg])" 'Command Text
+            szSQLCommand += " VALUES(@LastValue,@DateTime"
+            szSQLCommand += ",@Harman_No"
+            szSQLCommand += ",@Pompa_No"
+            szSQLCommand += ",@Sayac_No"
+            szSQLCommand += ",@Tank_No"
+            szSQLCommand += ",@Talep_Kg)"
+            Dim cmd As New SqlCommand(szSQLCommand, SQL)
             ' szValue is text, but + with an Integer adds as numbers. For example, "41" + 1 gives
             ' 42, which is stored as "42".
             cmd.Parameters.AddWithValue("@LastValue", CStr(szValue + 1))
@@ -238,9 +238,9 @@ Public Class MainClass
             ' YRD_28 is converted to Byte for the call. Text that is not a number from 0 to 255
             ' throws, the row is not written, and the Catch below shows the error. A valid number
             ' outside the map is logged as "YOK".
-            cmd.Parameters.AddWithValue("@Sayac_No", CStr(FlowMt_Bul(YRD_28)))
+            cmd.Parameters.AddWithValue("@Sayac_No", FlowMt_Bul(YRD_28))
             ' Same Byte conversion and "YOK" fallback as the meter code, using Tank_Bul.
-            cmd.Parameters.AddWithValue("@Tank_No", CStr(Tank_Bul(YRD_29)))
+            cmd.Parameters.AddWithValue("@Tank_No", Tank_Bul(YRD_29))
             cmd.Parameters.AddWithValue("@Talep_Kg", CStr(YRD_37))
             cmd.ExecuteNonQuery()
             SQL.Close()
