@@ -106,55 +106,55 @@ Public Class MainClass
     Function FlwMtCheck(ByVal FlowNo As Byte)
         ' Drops the first character of the pump name, e.g. "P401" becomes "401" and "P438P"
         ' becomes "438P". An empty or Nothing YRD_25 raises an error.
-        Dim instr As String = Mid(YRD_25, 2, YRD_25.Length - 1)
+        Dim PompaNo As String = Mid(YRD_25, 2, YRD_25.Length - 1)
 
-        If FlowNo = 1 And instr <> "401" Then
+        If FlowNo = 1 And PompaNo <> "401" Then
             Return False
-        ElseIf FlowNo = 2 And instr <> "402" Then
+        ElseIf FlowNo = 2 And PompaNo <> "402" Then
             Return False
-        ElseIf FlowNo = 3 And instr <> "403" Then
+        ElseIf FlowNo = 3 And PompaNo <> "403" Then
             Return False
-        ElseIf FlowNo = 4 And instr <> "404" Then
+        ElseIf FlowNo = 4 And PompaNo <> "404" Then
             Return False
-        ElseIf FlowNo = 5 And instr <> "405" Then
+        ElseIf FlowNo = 5 And PompaNo <> "405" Then
             Return False
-        ElseIf FlowNo = 6 And instr <> "406" Then
+        ElseIf FlowNo = 6 And PompaNo <> "406" Then
             Return False
-        ElseIf FlowNo = 7 And instr <> "424" Then
+        ElseIf FlowNo = 7 And PompaNo <> "424" Then
             Return False
-        ElseIf FlowNo = 8 And instr <> "429" Then
+        ElseIf FlowNo = 8 And PompaNo <> "429" Then
             Return False
-        ElseIf FlowNo = 9 And instr <> "430" Then
+        ElseIf FlowNo = 9 And PompaNo <> "430" Then
             Return False
-        ElseIf FlowNo = 10 And instr <> "434" Then
+        ElseIf FlowNo = 10 And PompaNo <> "434" Then
             Return False
-        ElseIf FlowNo = 11 And instr <> "438P" Then
+        ElseIf FlowNo = 11 And PompaNo <> "438P" Then
             Return False
-        ElseIf FlowNo = 12 And instr <> "407" Then
+        ElseIf FlowNo = 12 And PompaNo <> "407" Then
             Return False
-        ElseIf FlowNo = 13 And instr <> "408" Then
+        ElseIf FlowNo = 13 And PompaNo <> "408" Then
             Return False
-        ElseIf FlowNo = 14 And instr <> "418" Then
+        ElseIf FlowNo = 14 And PompaNo <> "418" Then
             Return False
-        ElseIf FlowNo = 15 And instr <> "419" Then
+        ElseIf FlowNo = 15 And PompaNo <> "419" Then
             Return False
-        ElseIf FlowNo = 16 And instr <> "422" Then
+        ElseIf FlowNo = 16 And PompaNo <> "422" Then
             Return False
-        ElseIf FlowNo = 17 And instr <> "423" Then
+        ElseIf FlowNo = 17 And PompaNo <> "423" Then
             Return False
-        ElseIf FlowNo = 18 And instr <> "431" Then
+        ElseIf FlowNo = 18 And PompaNo <> "431" Then
             Return False
-        ElseIf FlowNo = 19 And instr <> "435" Then
+        ElseIf FlowNo = 19 And PompaNo <> "435" Then
             Return False
-        ElseIf FlowNo = 20 And instr <> "436" Then
+        ElseIf FlowNo = 20 And PompaNo <> "436" Then
             Return False
-        ElseIf FlowNo = 21 And instr <> "Y1" Then
+        ElseIf FlowNo = 21 And PompaNo <> "Y1" Then
             Return False
-        ElseIf FlowNo = 22 And instr <> "Y2" Then
+        ElseIf FlowNo = 22 And PompaNo <> "Y2" Then
             Return False
-        ElseIf FlowNo = 23 And instr <> "Y3" Then
+        ElseIf FlowNo = 23 And PompaNo <> "Y3" Then
             Return False
-        ElseIf FlowNo = 24 And instr <> "Y4" Then
+        ElseIf FlowNo = 24 And PompaNo <> "Y4" Then
             Return False
         Else : Return True
         End If
@@ -167,7 +167,7 @@ Public Class MainClass
     ''' number.
     ''' </summary>
     Function DevreCheck(ByVal TankNo As Byte)
-        Select Case CStr(RenkBul(TankNo))
+        Select Case RenkBul(TankNo)
 
             'Harman Tank Direkt Check>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>
             Case "Sarı"
@@ -273,45 +273,45 @@ Public Class MainClass
     ''' pump left at 0 is never matched.
     ''' </summary>
     Function TankCheck(ByVal TankNo As Byte)
-        Dim instr As String = ""
-        If TANK_NO_P1 = TankNo Then instr = instr & "P113 "
-        If TANK_NO_P2 = TankNo Then instr = instr & "P401 "
-        If TANK_NO_P3 = TankNo Then instr = instr & "P402 "
-        If TANK_NO_P4 = TankNo Then instr = instr & "P403 "
-        If TANK_NO_P5 = TankNo Then instr = instr & "P404 "
-        If TANK_NO_P6 = TankNo Then instr = instr & "P405 "
-        If TANK_NO_P7 = TankNo Then instr = instr & "P406 "
-        If TANK_NO_P8 = TankNo Then instr = instr & "P416 "
-        If TANK_NO_P9 = TankNo Then instr = instr & "P424 "
-        If TANK_NO_P10 = TankNo Then instr = instr & "P425 "
-        If TANK_NO_P11 = TankNo Then instr = instr & "P426 "
-        If TANK_NO_P12 = TankNo Then instr = instr & "P429 "
-        If TANK_NO_P13 = TankNo Then instr = instr & "P430 "
-        If TANK_NO_P14 = TankNo Then instr = instr & "P434 "
-        If TANK_NO_P15 = TankNo Then instr = instr & "P437 "
-        If TANK_NO_P16 = TankNo Then instr = instr & "P438P "
-        If TANK_NO_P17 = TankNo Then instr = instr & "P439 "
-        If TANK_NO_P18 = TankNo Then instr = instr & "P440 "
-        If TANK_NO_P19 = TankNo Then instr = instr & "P441 "
-        If TANK_NO_P20 = TankNo Then instr = instr & "P442 "
-        If TANK_NO_P21 = TankNo Then instr = instr & "P461 "
-        If TANK_NO_P22 = TankNo Then instr = instr & "P503 "
-        If TANK_NO_P23 = TankNo Then instr = instr & "P618 "
-        If TANK_NO_P24 = TankNo Then instr = instr & "P619 "
-        If TANK_NO_P25 = TankNo Then instr = instr & "P620 "
-        If TANK_NO_P26 = TankNo Then instr = instr & "P621 "
-        If TANK_NO_P27 = TankNo Then instr = instr & "P407 "
-        If TANK_NO_P28 = TankNo Then instr = instr & "P408 "
-        If TANK_NO_P29 = TankNo Then instr = instr & "P418 "
-        If TANK_NO_P30 = TankNo Then instr = instr & "P419 "
-        If TANK_NO_P31 = TankNo Then instr = instr & "P422 "
-        If TANK_NO_P32 = TankNo Then instr = instr & "P423 "
-        If TANK_NO_P33 = TankNo Then instr = instr & "P431 "
-        If TANK_NO_P34 = TankNo Then instr = instr & "P435 "
-        If TANK_NO_P35 = TankNo Then instr = instr & "P436 "
-        If TANK_NO_P36 = TankNo Then instr = instr & "PB1 "
+        Dim isim As String = ""
+        If TANK_NO_P1 = TankNo Then isim = isim & "P113 "
+        If TANK_NO_P2 = TankNo Then isim = isim & "P401 "
+        If TANK_NO_P3 = TankNo Then isim = isim & "P402 "
+        If TANK_NO_P4 = TankNo Then isim = isim & "P403 "
+        If TANK_NO_P5 = TankNo Then isim = isim & "P404 "
+        If TANK_NO_P6 = TankNo Then isim = isim & "P405 "
+        If TANK_NO_P7 = TankNo Then isim = isim & "P406 "
+        If TANK_NO_P8 = TankNo Then isim = isim & "P416 "
+        If TANK_NO_P9 = TankNo Then isim = isim & "P424 "
+        If TANK_NO_P10 = TankNo Then isim = isim & "P425 "
+        If TANK_NO_P11 = TankNo Then isim = isim & "P426 "
+        If TANK_NO_P12 = TankNo Then isim = isim & "P429 "
+        If TANK_NO_P13 = TankNo Then isim = isim & "P430 "
+        If TANK_NO_P14 = TankNo Then isim = isim & "P434 "
+        If TANK_NO_P15 = TankNo Then isim = isim & "P437 "
+        If TANK_NO_P16 = TankNo Then isim = isim & "P438P "
+        If TANK_NO_P17 = TankNo Then isim = isim & "P439 "
+        If TANK_NO_P18 = TankNo Then isim = isim & "P440 "
+        If TANK_NO_P19 = TankNo Then isim = isim & "P441 "
+        If TANK_NO_P20 = TankNo Then isim = isim & "P442 "
+        If TANK_NO_P21 = TankNo Then isim = isim & "P461 "
+        If TANK_NO_P22 = TankNo Then isim = isim & "P503 "
+        If TANK_NO_P23 = TankNo Then isim = isim & "P618 "
+        If TANK_NO_P24 = TankNo Then isim = isim & "P619 "
+        If TANK_NO_P25 = TankNo Then isim = isim & "P620 "
+        If TANK_NO_P26 = TankNo Then isim = isim & "P621 "
+        If TANK_NO_P27 = TankNo Then isim = isim & "P407 "
+        If TANK_NO_P28 = TankNo Then isim = isim & "P408 "
+        If TANK_NO_P29 = TankNo Then isim = isim & "P418 "
+        If TANK_NO_P30 = TankNo Then isim = isim & "P419 "
+        If TANK_NO_P31 = TankNo Then isim = isim & "P422 "
+        If TANK_NO_P32 = TankNo Then isim = isim & "P423 "
+        If TANK_NO_P33 = TankNo Then isim = isim & "P431 "
+        If TANK_NO_P34 = TankNo Then isim = isim & "P435 "
+        If TANK_NO_P35 = TankNo Then isim = isim & "P436 "
+        If TANK_NO_P36 = TankNo Then isim = isim & "PB1 "
 
-        Return instr
+        Return isim
     End Function
 
 
