@@ -5,12 +5,12 @@ Public Class MainClass
     Public RAPOR_DATE As Date
     Public RAPOR_HARMAN_NO As String
     Sub Load()
-        Dim mySQlConnection As System.Data.SqlClient.SqlConnection
-        mySQlConnection = New System.Data.SqlClient.SqlConnection
+        Dim mySQLConnection As System.Data.SqlClient.SqlConnection
+        mySQLConnection = New System.Data.SqlClient.SqlConnection
         Try
 
-            mySQlConnection.ConnectionString = "Server=(local)\DralaLio;uid=sa;pwd=YOUR_PASSWORD;database=Sayac_Database"
-            mySQlConnection.Open()
+            mySQLConnection.ConnectionString = "Server=(local)\DralaLio;uid=sa;pwd=YOUR_PASSWORD;database=Sayac_Database"
+            mySQLConnection.Open()
 
 
             Dim myCommand As System.Data.SqlClient.SqlCommand
@@ -27,7 +27,7 @@ Public Class MainClass
                 mySQLString = mySQLString & " and [Harman_No] = @Harman_No"
             End If
 
-            myCommand = New System.Data.SqlClient.SqlCommand(mySQLString, mySQlConnection)
+            myCommand = New System.Data.SqlClient.SqlCommand(mySQLString, mySQLConnection)
             myCommand.Parameters.AddWithValue("@D_1", D_1)
             myCommand.Parameters.AddWithValue("@D_2", D_2)
             If RAPOR_HARMAN_NO <> "" Then
@@ -46,7 +46,7 @@ Public Class MainClass
                 If N > 1023 Then Exit While
                 Dim A As String = N & "¶"
                 For Sayac = 0 To myReader.FieldCount - 1
-                    A = A & (myReader.Item(Sayac) & "¶")
+                    A = A & myReader.Item(Sayac) & "¶"
                     ' Column 5 is Transfer_Kg, so the difference field goes right after it. With a
                     ' transfer it is Transfer_Kg minus Talep_Kg (1050 - 1000 gives 50) and the
                     ' record is closed. A null transfer gives the negated request ("-1000") and an
@@ -63,20 +63,20 @@ Public Class MainClass
                 Next Sayac
                 ' Last field is the flag: 0 for closed, 1 for open.
                 If Devam = False Then
-                    A = A & (0) & "¶"
+                    A = A & 0 & "¶"
                 Else
-                    A = A & (1) & "¶"
+                    A = A & 1 & "¶"
                 End If
 
                 PrintLine(1, A)
             End While
 
-            mySQlConnection.Close()
+            mySQLConnection.Close()
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString, ex.Message)
         Finally
-            mySQlConnection.Close()
+            mySQLConnection.Close()
         End Try
         ' This is a separate Try so file 1 is closed even when the query failed.
         Try
